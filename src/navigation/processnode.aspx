@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" ViewStateEncryptionMode="Always" Inherits="navigation_processnode" CodeFile="~/navigation/processnode.aspx.vb" %>
+<%@ Page Language="VB" AutoEventWireup="false" ViewStateEncryptionMode="Always" Inherits="navigation_processnode" CodeBehind="~/navigation/processnode.aspx.vb" %>
 
 <!DOCTYPE html>
 
